@@ -11,6 +11,11 @@ Module Main
     Friend Const EIM_T9 = &H1
     Friend Const EIM_NUMBERS = &H2
     Friend Const EIM_Text = &H3
+    ' Input modes handed to SetInput
+    Friend Enum CtlInputMode
+        FullEntry = EIM_Text
+        OnlyAlphanumeric = EIM_T9
+    End Enum
     Friend Const GW_CHILD = 5
     ' Send Message to All
     Friend Const HWND_BROADCAST = &HFFFF
