@@ -36,6 +36,7 @@ Module Main
     ''' The eight Short fields are passed to CeRunAppAtTime in declaration order, which matches the
     ''' native SYSTEMTIME layout, so their order must not change.
     ''' </summary>
+    <StructLayout(LayoutKind.Sequential)> _
     Public Class SysTime
         Private myYear As Short
         Private myMonth As Short

@@ -347,7 +347,7 @@ Public Class Setup
     ''' throw when the file is absent.
     ''' </summary>
     Private Sub ckbActiveStartup_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbActiveStartup.CheckStateChanged
-        Dim sourcePath As String = Path & "\Program Files\SmartProfile\SmartProfile.txt"
+        Dim sourcePath As String = Path & "\Program Files\SmartProfile\SmartProfile.lnk"
         Dim destShort As String = Path & "\Windows\Startup\SmartProfile.lnk"
         If ckbActiveStartup.Checked Then
             SettingValues.ActiveAtStartup = True
@@ -1000,6 +1000,7 @@ Public Class Setup
         Dim rkLocTest As Microsoft.Win32.RegistryKey, ActiveProfile As String, value As Boolean
         rkLocTest = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("ControlPanel\\Profiles")
         ActiveProfile = rkLocTest.GetValue("ActiveProfile")
+        rkLocTest.Close()
         If Profile = "Outdoor" Then Profile = "Loud"
         If Profile = ActiveProfile Then
             value = True
