@@ -200,7 +200,7 @@ Public Class Friday
         Draw.DrawLine(DrawPen, 8, (ckbPeriod2.Top - 6), cmbProfile2.Right, (ckbPeriod2.Top - 6))
         Draw.DrawLine(DrawPen, 8, (ckbPeriod3.Top - 6), cmbProfile3.Right, (ckbPeriod3.Top - 6))
     End Sub
-    Private Sub ckbOverride_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbOverride.CheckStateChanged
+    Private Sub ckbOverride_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbOverride.CheckedChanged
         If ckbOverride.Checked Then
             DayEnabled()
         Else
@@ -252,7 +252,7 @@ Public Class Friday
         Main.SettingValues.Day(ViewDay).Profile3 = cmbProfile3.SelectedIndex
     End Sub
 
-    Private Sub ckbPeriod1_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod1.CheckStateChanged
+    Private Sub ckbPeriod1_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod1.CheckedChanged
         ' A period's fields are editable only while both its own box and the override box are
         ' checked.
         If ckbPeriod1.Checked And ckbOverride.Checked Then
@@ -270,7 +270,7 @@ Public Class Friday
         End If
     End Sub
 
-    Private Sub ckbPeriod2_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod2.CheckStateChanged
+    Private Sub ckbPeriod2_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod2.CheckedChanged
         If ckbPeriod2.Checked And ckbOverride.Checked Then
             cmbProfile2.Enabled = True
             dtpBeg2.Enabled = True
@@ -286,7 +286,7 @@ Public Class Friday
         End If
     End Sub
 
-    Private Sub ckbPeriod3_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod3.CheckStateChanged
+    Private Sub ckbPeriod3_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod3.CheckedChanged
         If ckbPeriod3.Checked And ckbOverride.Checked Then
             cmbProfile3.Enabled = True
             dtpBeg3.Enabled = True

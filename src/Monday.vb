@@ -211,7 +211,7 @@ Public Class Monday
     ''' <summary>
     ''' Turning the override off disables everything. Turning it on re-enables by period.
     ''' </summary>
-    Private Sub ckbOverride_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbOverride.CheckStateChanged
+    Private Sub ckbOverride_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbOverride.CheckedChanged
         If ckbOverride.Checked = True Then
             DayEnabled()
         Else
@@ -264,7 +264,7 @@ Public Class Monday
 
     End Sub
 
-    Private Sub ckbPeriod1_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod1.CheckStateChanged
+    Private Sub ckbPeriod1_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod1.CheckedChanged
         ' A period's inputs are usable only when both its own box and the day override are
         ' checked.
         If (ckbPeriod1.Checked = True And ckbOverride.Checked = True) Then
@@ -282,7 +282,7 @@ Public Class Monday
         End If
     End Sub
 
-    Private Sub ckbPeriod2_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod2.CheckStateChanged
+    Private Sub ckbPeriod2_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod2.CheckedChanged
         If (ckbPeriod2.Checked = True And ckbOverride.Checked = True) Then
             cmbProfile2.Enabled = True
             dtpBeg2.Enabled = True
@@ -298,7 +298,7 @@ Public Class Monday
         End If
     End Sub
 
-    Private Sub ckbPeriod3_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod3.CheckStateChanged
+    Private Sub ckbPeriod3_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod3.CheckedChanged
         If (ckbPeriod3.Checked = True And ckbOverride.Checked = True) Then
             cmbProfile3.Enabled = True
             dtpBeg3.Enabled = True

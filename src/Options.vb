@@ -22,7 +22,7 @@ Public Class Options
         Me.Close()
     End Sub
 
-    Private Sub ckbUnlock_CheckStateChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ckbUnlock.CheckStateChanged
+    Private Sub ckbUnlock_CheckStateChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ckbUnlock.CheckedChanged
         If ckbUnlock.Checked = True Then
             Me.txtCode.Enabled = True
         Else

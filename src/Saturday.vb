@@ -232,7 +232,7 @@ Public Class Saturday
         g.DrawLine(blackPen, 8, ckbPeriod3.Top - 6, cmbProfile3.Right, ckbPeriod3.Top - 6)
     End Sub
 
-    Private Sub ckbOverride_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbOverride.CheckStateChanged
+    Private Sub ckbOverride_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbOverride.CheckedChanged
         If ckbOverride.Checked Then
             DayEnabled()
         Else
@@ -298,7 +298,7 @@ Public Class Saturday
     ''' <summary>
     ''' A period is editable only while both its own box and the override box are checked.
     ''' </summary>
-    Private Sub ckbPeriod1_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod1.CheckStateChanged
+    Private Sub ckbPeriod1_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod1.CheckedChanged
         If ckbPeriod1.Checked And ckbOverride.Checked Then
             cmbProfile1.Enabled = True
             dtpBeg1.Enabled = True
@@ -314,7 +314,7 @@ Public Class Saturday
         End If
     End Sub
 
-    Private Sub ckbPeriod2_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod2.CheckStateChanged
+    Private Sub ckbPeriod2_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod2.CheckedChanged
         If ckbPeriod2.Checked And ckbOverride.Checked Then
             cmbProfile2.Enabled = True
             dtpBeg2.Enabled = True
@@ -330,7 +330,7 @@ Public Class Saturday
         End If
     End Sub
 
-    Private Sub ckbPeriod3_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod3.CheckStateChanged
+    Private Sub ckbPeriod3_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod3.CheckedChanged
         If ckbPeriod3.Checked And ckbOverride.Checked Then
             cmbProfile3.Enabled = True
             dtpBeg3.Enabled = True

@@ -346,7 +346,7 @@ Public Class Setup
     ''' A shortcut in \Windows\Startup makes the program start with the device. File.Delete does not
     ''' throw when the file is absent.
     ''' </summary>
-    Private Sub ckbActiveStartup_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbActiveStartup.CheckStateChanged
+    Private Sub ckbActiveStartup_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbActiveStartup.CheckedChanged
         Dim sourcePath As String = Path & "\Program Files\SmartProfile\SmartProfile.lnk"
         Dim destShort As String = Path & "\Windows\Startup\SmartProfile.lnk"
         If ckbActiveStartup.Checked Then
@@ -412,7 +412,7 @@ Public Class Setup
         cmbFromNow.SelectedIndex = 0
     End Sub
 
-    Private Sub ckbAutomatic_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbAutomatic.CheckStateChanged
+    Private Sub ckbAutomatic_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbAutomatic.CheckedChanged
         If ckbAutomatic.Checked Then
             SettingValues.Automatic = True
             DisableFromNow()
@@ -423,7 +423,7 @@ Public Class Setup
         End If
     End Sub
 
-    Private Sub ckbBusy_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CkbBusy.CheckStateChanged
+    Private Sub ckbBusy_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CkbBusy.CheckedChanged
         If CkbBusy.Checked Then
             SettingValues.Busy = True
         Else
@@ -431,7 +431,7 @@ Public Class Setup
         End If
     End Sub
 
-    Private Sub ckbFree_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbFree.CheckStateChanged
+    Private Sub ckbFree_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbFree.CheckedChanged
         If ckbFree.Checked Then
             SettingValues.Free = True
         Else
@@ -439,7 +439,7 @@ Public Class Setup
         End If
     End Sub
 
-    Private Sub ckbTentative_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbTentative.CheckStateChanged
+    Private Sub ckbTentative_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbTentative.CheckedChanged
         If ckbTentative.Checked Then
             SettingValues.Tentative = True
         Else
@@ -922,7 +922,7 @@ Public Class Setup
         Exit Sub
     End Sub
 
-    Private Sub ckbOutofOffice_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbOutofOffice.CheckStateChanged
+    Private Sub ckbOutofOffice_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbOutofOffice.CheckedChanged
         If ckbOutofOffice.Checked Then
             SettingValues.OutofOffice = True
         Else

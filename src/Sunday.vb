@@ -184,7 +184,7 @@ Public Class Sunday
     ''' <summary>
     ''' Turning the override off disables every period control, whatever the period boxes show.
     ''' </summary>
-    Private Sub ckbOverride_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ckbOverride.CheckStateChanged
+    Private Sub ckbOverride_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ckbOverride.CheckedChanged
         If ckbOverride.Checked Then
             DayEnabled()
         Else
@@ -231,7 +231,7 @@ Public Class Sunday
         SettingValues.Day(CInt(ViewDay)).EndTime3 = Me.dtpEnd3.Value.Hour.ToString("0#") & ":" & Me.dtpEnd3.Value.Minute.ToString("0#")
         SettingValues.Day(CInt(ViewDay)).Profile3 = Me.cmbProfile3.SelectedIndex
     End Sub
-    Private Sub ckbPeriod1_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ckbPeriod1.CheckStateChanged
+    Private Sub ckbPeriod1_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ckbPeriod1.CheckedChanged
         ' A period's controls are editable only while both its own box and the day override are
         ' checked.
         If ckbPeriod1.Checked And ckbOverride.Checked Then
@@ -248,7 +248,7 @@ Public Class Sunday
             Me.txtEnd1.Enabled = False
         End If
     End Sub
-    Private Sub ckbPeriod2_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ckbPeriod2.CheckStateChanged
+    Private Sub ckbPeriod2_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ckbPeriod2.CheckedChanged
         If ckbPeriod2.Checked And ckbOverride.Checked Then
             Me.cmbProfile2.Enabled = True
             Me.dtpBeg2.Enabled = True
@@ -263,7 +263,7 @@ Public Class Sunday
             Me.txtEnd2.Enabled = False
         End If
     End Sub
-    Private Sub ckbPeriod3_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ckbPeriod3.CheckStateChanged
+    Private Sub ckbPeriod3_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ckbPeriod3.CheckedChanged
         If ckbPeriod3.Checked And ckbOverride.Checked Then
             Me.cmbProfile3.Enabled = True
             Me.dtpBeg3.Enabled = True

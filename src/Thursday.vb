@@ -227,7 +227,7 @@ Public Class Thursday
         grfx.DrawLine(penn, 8, ckbPeriod3.Top - 6, cmbProfile3.Right, ckbPeriod3.Top - 6)
     End Sub
 
-    Private Sub ckbOverride_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ckbOverride.CheckStateChanged
+    Private Sub ckbOverride_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ckbOverride.CheckedChanged
         If ckbOverride.Checked = True Then
             DayEnabled()
         Else
@@ -286,7 +286,7 @@ Public Class Thursday
         SettingValues.Day(ViewDay).EndTime3 = dtpEnd3.Value.Hour.ToString("0#") & ":" & dtpEnd3.Value.Minute.ToString("0#")
         SettingValues.Day(ViewDay).Profile3 = cmbProfile3.SelectedIndex
     End Sub
-    Private Sub ckbPeriod1_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod1.CheckStateChanged
+    Private Sub ckbPeriod1_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod1.CheckedChanged
 
         ' A period's controls are usable only when both its own box and the override box are
         ' checked.
@@ -305,7 +305,7 @@ Public Class Thursday
         End If
     End Sub
 
-    Private Sub ckbPeriod2_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod2.CheckStateChanged
+    Private Sub ckbPeriod2_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod2.CheckedChanged
         If ckbPeriod2.Checked = True And ckbOverride.Checked = True Then
             cmbProfile2.Enabled = True
             dtpBeg2.Enabled = True
@@ -320,7 +320,7 @@ Public Class Thursday
             txtEnd2.Enabled = False
         End If
     End Sub
-    Private Sub ckbPeriod3_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod3.CheckStateChanged
+    Private Sub ckbPeriod3_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod3.CheckedChanged
         If ckbPeriod3.Checked = True And ckbOverride.Checked = True Then
             cmbProfile3.Enabled = True
             dtpBeg3.Enabled = True

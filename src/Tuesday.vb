@@ -193,7 +193,7 @@ Public Class Tuesday
         g.DrawLine(ThisPen, 8, ckbPeriod3.Top - 6, cmbProfile3.Right, ckbPeriod3.Top - 6)
     End Sub
 
-    Private Sub ckbOverride_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbOverride.CheckStateChanged
+    Private Sub ckbOverride_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbOverride.CheckedChanged
         If ckbOverride.Checked = True Then
             Call DayEnabled()
         Else
@@ -247,7 +247,7 @@ Public Class Tuesday
         SettingValues.Day(ViewDay).Profile3 = cmbProfile3.SelectedIndex
     End Sub
 
-    Private Sub ckbPeriod1_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod1.CheckStateChanged
+    Private Sub ckbPeriod1_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod1.CheckedChanged
         ' A period's controls are usable only while both its own check box and the day override
         ' are checked.
         If ckbPeriod1.Checked = True And ckbOverride.Checked = True Then
@@ -265,7 +265,7 @@ Public Class Tuesday
         End If
     End Sub
 
-    Private Sub ckbPeriod2_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod2.CheckStateChanged
+    Private Sub ckbPeriod2_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod2.CheckedChanged
         If ckbPeriod2.Checked = True And ckbOverride.Checked = True Then
             cmbProfile2.Enabled = True
             dtpBeg2.Enabled = True
@@ -281,7 +281,7 @@ Public Class Tuesday
         End If
     End Sub
 
-    Private Sub ckbPeriod3_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod3.CheckStateChanged
+    Private Sub ckbPeriod3_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod3.CheckedChanged
         If ckbPeriod3.Checked = True And ckbOverride.Checked = True Then
             cmbProfile3.Enabled = True
             dtpBeg3.Enabled = True

@@ -224,7 +224,7 @@ Public Class Wednesday
         drawArea.DrawLine(drawPen, 8, ckbPeriod3.Top - 6, cmbProfile3.Right, ckbPeriod3.Top - 6)
     End Sub
 
-    Private Sub ckbOverride_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbOverride.CheckStateChanged
+    Private Sub ckbOverride_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbOverride.CheckedChanged
         If ckbOverride.Checked Then
             DayEnabled()
         Else
@@ -280,7 +280,7 @@ Public Class Wednesday
         SettingValues.Day(ViewDay).Profile3 = cmbProfile3.SelectedIndex
     End Sub
 
-    Private Sub ckbPeriod1_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod1.CheckStateChanged
+    Private Sub ckbPeriod1_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod1.CheckedChanged
         ' Both conditions are required, so a checked period stays locked while the day override is
         ' off.
         If ckbPeriod1.Checked And ckbOverride.Checked Then
@@ -298,7 +298,7 @@ Public Class Wednesday
         End If
     End Sub
 
-    Private Sub ckbPeriod2_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod2.CheckStateChanged
+    Private Sub ckbPeriod2_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod2.CheckedChanged
         If ckbPeriod2.Checked And ckbOverride.Checked Then
             cmbProfile2.Enabled = True
             dtpBeg2.Enabled = True
@@ -314,7 +314,7 @@ Public Class Wednesday
         End If
     End Sub
 
-    Private Sub ckbPeriod3_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod3.CheckStateChanged
+    Private Sub ckbPeriod3_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbPeriod3.CheckedChanged
         If ckbPeriod3.Checked And ckbOverride.Checked Then
             cmbProfile3.Enabled = True
             dtpBeg3.Enabled = True
