@@ -1,13 +1,17 @@
 ' Stand-in for the phone's browser iexplore.exe: prints the address it was asked to open and, for
-' a local file, whether that file exists.
+' a local file, whether that file exists; the same lines go to the file named by IEXPLORE_LOG,
+' where that is set.
 Module iexplore
 
     Sub Main(ByVal args() As String)
         Dim address As String = String.Join(" ", args)
-        Console.WriteLine("iexplore: open " & address)
+        Dim report As String = "iexplore: open " & address
         If address.StartsWith("\") OrElse address.StartsWith("/") Then
-            Console.WriteLine("iexplore: local file " & If(File.Exists(address), "found", "missing"))
+            report &= Environment.NewLine & "iexplore: local file " & If(File.Exists(address), "found", "missing")
         End If
+        Console.WriteLine(report)
+        Dim log As String = Environment.GetEnvironmentVariable("IEXPLORE_LOG")
+        If Not String.IsNullOrEmpty(log) Then File.AppendAllText(log, report & Environment.NewLine)
     End Sub
 
 End Module
