@@ -6,7 +6,7 @@ for project in tests/SmartProfile.Tests.vbproj stubs/ChangeProfile/ChangeProfile
     dotnet build -nologo -v q "$project"
 done
 cp stubs/ChangeProfile/bin/Debug/net48/ChangeProfile.exe tests/bin/Debug/net48/
-for dir in src/bin/Debug/net48 tests/bin/Debug/net48; do
-    gcc -shared -fPIC -o "$dir/libcoredll.so" stubs/coredll/coredll.c
-    cp "$dir/libcoredll.so" "$dir/libCoreDll.so"
-done
+# Mono looks the library up by the exact name the code declares: coredll.dll and CoreDll.dll.
+gcc -shared -fPIC -o src/bin/Debug/net48/libcoredll.so stubs/coredll/coredll.c
+cp src/bin/Debug/net48/libcoredll.so src/bin/Debug/net48/libCoreDll.so
+cp src/bin/Debug/net48/libcoredll.so src/bin/Debug/net48/libCoreDll.so tests/bin/Debug/net48/

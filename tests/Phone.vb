@@ -67,12 +67,16 @@ Friend Module Phone
         End Using
     End Sub
 
-    ''' <summary>Waits for the ChangeProfile stand-in the program started.</summary>
-    Friend Function WaitForProfile(ByVal profile As String) As String
+    ''' <summary>Waits up to 15 s for a stand-in the program started to have done its work.</summary>
+    Friend Sub WaitForStandIn(ByVal done As Func(Of Boolean))
         Dim until As Date = Date.Now.AddSeconds(15)
-        Do While ActiveProfile() <> profile And Date.Now < until
+        Do Until done() Or Date.Now > until
             Threading.Thread.Sleep(100)
         Loop
+    End Sub
+
+    Friend Function WaitForProfile(ByVal profile As String) As String
+        WaitForStandIn(Function() ActiveProfile() = profile)
         Return ActiveProfile()
     End Function
 

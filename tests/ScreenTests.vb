@@ -144,10 +144,7 @@ Public Class ScreenTests
         Environment.SetEnvironmentVariable("IEXPLORE_LOG", log)
         Dim form As SmartProfile.Setup = OpenSetup()
         form.MenuHelp.PerformClick()
-        Dim until As Date = Date.Now.AddSeconds(15)
-        Do Until File.Exists(log) Or Date.Now > until
-            Threading.Thread.Sleep(100)
-        Loop
+        WaitForStandIn(Function() File.Exists(log))
         ' Mono's argument splitting drops the backslashes on the way to the browser.
         Dim opened As String = File.ReadAllLines(log)(0)
         Assert.StartsWith("iexplore: open " & root, opened)
