@@ -1021,7 +1021,7 @@ Public Class Setup
     End Sub
 
     Private Sub MenuHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuHelp.Click
-        Run("\windows\iexplore.exe", Path & "\program files\smartprofile\smartprofile.htm")
+        Run("\windows\iexplore.exe", """" & Path & "\program files\smartprofile\smartprofile.htm""")
     End Sub
 
     Private Sub MenuCat_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuCat.Click

@@ -145,10 +145,7 @@ Public Class ScreenTests
         Dim form As SmartProfile.Setup = OpenSetup()
         form.MenuHelp.PerformClick()
         WaitForStandIn(Function() File.Exists(log))
-        ' Mono's argument splitting drops the backslashes on the way to the browser.
-        Dim opened As String = File.ReadAllLines(log)(0)
-        Assert.StartsWith("iexplore: open " & root, opened)
-        Assert.EndsWith("smartprofile.htm", opened)
+        Assert.Equal({"iexplore: open " & root & "\program files\smartprofile\smartprofile.htm", "iexplore: local file found"}, File.ReadAllLines(log))
         form.Dispose()
     End Sub
 
