@@ -21,13 +21,8 @@ Public Class TimerTests
         Tick(form)
         Assert.True(form.Switched)
         Assert.Equal("Normal", ReadProfileFile(root))
-        Do While Date.Now <= form.CurrentEnd
-            Threading.Thread.Sleep(200)
-        Loop
-        For i As Integer = 1 To 3
-            Tick(form)
-        Next
         Assert.Equal("Normal", WaitForProfile("Normal"))
+        Assert.True(Date.Now >= form.CurrentEnd)
         Tick(form)
         Assert.False(form.Switched)
         Assert.Equal("None", ReadProfileFile(root))
