@@ -199,6 +199,8 @@ Public Class Friday
         Draw.DrawLine(DrawPen, 8, (ckbPeriod1.Top - 6), cmbProfile1.Right, (ckbPeriod1.Top - 6))
         Draw.DrawLine(DrawPen, 8, (ckbPeriod2.Top - 6), cmbProfile2.Right, (ckbPeriod2.Top - 6))
         Draw.DrawLine(DrawPen, 8, (ckbPeriod3.Top - 6), cmbProfile3.Right, (ckbPeriod3.Top - 6))
+        DrawPen.Dispose()
+        Draw.Dispose()
     End Sub
     Private Sub ckbOverride_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbOverride.CheckedChanged
         If ckbOverride.Checked Then

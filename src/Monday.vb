@@ -205,6 +205,8 @@ Public Class Monday
         myGraphics.DrawLine(clrPen, 8, (ckbPeriod1.Top - 6), cmbProfile1.Right, (ckbPeriod1.Top - 6))
         myGraphics.DrawLine(clrPen, 8, (ckbPeriod2.Top - 6), cmbProfile2.Right, (ckbPeriod2.Top - 6))
         myGraphics.DrawLine(clrPen, 8, (ckbPeriod3.Top - 6), cmbProfile3.Right, (ckbPeriod3.Top - 6))
+        clrPen.Dispose()
+        myGraphics.Dispose()
 
     End Sub
 

@@ -230,6 +230,8 @@ Public Class Saturday
         g.DrawLine(blackPen, 8, ckbPeriod1.Top - 6, cmbProfile1.Right, ckbPeriod1.Top - 6)
         g.DrawLine(blackPen, 8, ckbPeriod2.Top - 6, cmbProfile2.Right, ckbPeriod2.Top - 6)
         g.DrawLine(blackPen, 8, ckbPeriod3.Top - 6, cmbProfile3.Right, ckbPeriod3.Top - 6)
+        blackPen.Dispose()
+        g.Dispose()
     End Sub
 
     Private Sub ckbOverride_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbOverride.CheckedChanged

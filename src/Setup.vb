@@ -959,6 +959,8 @@ Public Class Setup
         ' Both reach the right edge of cmbNormal.
         l.DrawLine(Pen, 8, ckbActiveStartup.Top - 4, cmbNormal.Right, ckbActiveStartup.Top - 4)
         l.DrawLine(Pen, 8, lblNormal.Top - 8, cmbNormal.Right, lblNormal.Top - 8)
+        Pen.Dispose()
+        l.Dispose()
     End Sub
 
     ''' <summary>

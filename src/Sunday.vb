@@ -180,6 +180,8 @@ Public Class Sunday
         g.DrawLine(P, 8, ckbPeriod1.Top - 6, cmbProfile1.Right, ckbPeriod1.Top - 6)
         g.DrawLine(P, 8, ckbPeriod2.Top - 6, cmbProfile2.Right, ckbPeriod2.Top - 6)
         g.DrawLine(P, 8, ckbPeriod3.Top - 6, cmbProfile3.Right, ckbPeriod3.Top - 6)
+        P.Dispose()
+        g.Dispose()
     End Sub
     ''' <summary>
     ''' Turning the override off disables every period control, whatever the period boxes show.

@@ -225,6 +225,8 @@ Public Class Thursday
         grfx.DrawLine(penn, 8, ckbPeriod1.Top - 6, cmbProfile1.Right, ckbPeriod1.Top - 6)
         grfx.DrawLine(penn, 8, ckbPeriod2.Top - 6, cmbProfile2.Right, ckbPeriod2.Top - 6)
         grfx.DrawLine(penn, 8, ckbPeriod3.Top - 6, cmbProfile3.Right, ckbPeriod3.Top - 6)
+        penn.Dispose()
+        grfx.Dispose()
     End Sub
 
     Private Sub ckbOverride_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ckbOverride.CheckedChanged

@@ -191,6 +191,8 @@ Public Class Tuesday
         g.DrawLine(ThisPen, 8, ckbPeriod1.Top - 6, cmbProfile1.Right, ckbPeriod1.Top - 6)
         g.DrawLine(ThisPen, 8, ckbPeriod2.Top - 6, cmbProfile2.Right, ckbPeriod2.Top - 6)
         g.DrawLine(ThisPen, 8, ckbPeriod3.Top - 6, cmbProfile3.Right, ckbPeriod3.Top - 6)
+        ThisPen.Dispose()
+        g.Dispose()
     End Sub
 
     Private Sub ckbOverride_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbOverride.CheckedChanged
