@@ -117,15 +117,14 @@ Public Class Friday
     End Sub
 
     ''' <summary>
-    ''' Enables the period check boxes. Each period's fields follow the stored Period flag, not the
-    ''' current check box.
+    ''' Enables the period check boxes. Each period's fields follow the current check box.
     ''' </summary>
     Private Sub DayEnabled()
         ckbPeriod1.Enabled = True
         ckbPeriod2.Enabled = True
         ckbPeriod3.Enabled = True
 
-        If Main.SettingValues.Day(ViewDay).Period1 = "Y" Then
+        If ckbPeriod1.Checked Then
             dtpBeg1.Enabled = True
             dtpEnd1.Enabled = True
             txtBeg1.Enabled = True
@@ -139,7 +138,7 @@ Public Class Friday
             cmbProfile1.Enabled = False
         End If
 
-        If Main.SettingValues.Day(ViewDay).Period2 = "Y" Then
+        If ckbPeriod2.Checked Then
             dtpBeg2.Enabled = True
             dtpEnd2.Enabled = True
             txtBeg2.Enabled = True
@@ -153,7 +152,7 @@ Public Class Friday
             cmbProfile2.Enabled = False
         End If
 
-        If Main.SettingValues.Day(ViewDay).Period3 = "Y" Then
+        If ckbPeriod3.Checked Then
             dtpBeg3.Enabled = True
             dtpEnd3.Enabled = True
             txtBeg3.Enabled = True

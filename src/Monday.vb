@@ -115,14 +115,13 @@ Public Class Monday
     End Sub
 
     ''' <summary>
-    ''' Period controls are enabled from the stored Period flags, not from the current period check
-    ''' boxes.
+    ''' Period controls are enabled from the current period check boxes.
     ''' </summary>
     Private Sub DayEnabled()
         ckbPeriod1.Enabled = True
         ckbPeriod2.Enabled = True
         ckbPeriod3.Enabled = True
-        If SettingValues.Day(ViewDay).Period1 = "Y" Then
+        If ckbPeriod1.Checked Then
             dtpBeg1.Enabled = True
             dtpEnd1.Enabled = True
             txtBeg1.Enabled = True
@@ -136,7 +135,7 @@ Public Class Monday
             cmbProfile1.Enabled = False
         End If
 
-        If SettingValues.Day(ViewDay).Period2 = "Y" Then
+        If ckbPeriod2.Checked Then
             dtpBeg2.Enabled = True
             dtpEnd2.Enabled = True
             txtBeg2.Enabled = True
@@ -150,7 +149,7 @@ Public Class Monday
             cmbProfile2.Enabled = False
         End If
 
-        If SettingValues.Day(ViewDay).Period3 = "Y" Then
+        If ckbPeriod3.Checked Then
             dtpBeg3.Enabled = True
             dtpEnd3.Enabled = True
             txtBeg3.Enabled = True

@@ -145,14 +145,14 @@ Public Class Saturday
     End Sub
 
     ''' <summary>
-    ''' Period controls are enabled from the stored Period flags, not from the current check boxes.
+    ''' Period controls are enabled from the current check boxes.
     ''' </summary>
     Private Sub DayEnabled()
         ckbPeriod1.Enabled = True
         ckbPeriod2.Enabled = True
         ckbPeriod3.Enabled = True
 
-        If Main.SettingValues.Day(ViewDay).Period1 = "Y" Then
+        If ckbPeriod1.Checked Then
             dtpBeg1.Enabled = True
             dtpEnd1.Enabled = True
             txtBeg1.Enabled = True
@@ -166,7 +166,7 @@ Public Class Saturday
             cmbProfile1.Enabled = False
         End If
 
-        If Main.SettingValues.Day(ViewDay).Period2 = "Y" Then
+        If ckbPeriod2.Checked Then
             dtpBeg2.Enabled = True
             dtpEnd2.Enabled = True
             txtBeg2.Enabled = True
@@ -180,7 +180,7 @@ Public Class Saturday
             cmbProfile2.Enabled = False
         End If
 
-        If Main.SettingValues.Day(ViewDay).Period3 = "Y" Then
+        If ckbPeriod3.Checked Then
             dtpBeg3.Enabled = True
             dtpEnd3.Enabled = True
             txtBeg3.Enabled = True

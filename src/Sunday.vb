@@ -110,9 +110,8 @@ Public Class Sunday
         Me.ckbPeriod1.Enabled = True
         Me.ckbPeriod2.Enabled = True
         Me.ckbPeriod3.Enabled = True
-        ' This reads the saved period flags in SettingValues, not the current state of the check
-        ' boxes.
-        If SettingValues.Day(CInt(ViewDay)).Period1 = "Y" Then
+        ' This reads the current state of the check boxes.
+        If Me.ckbPeriod1.Checked Then
             Me.dtpBeg1.Enabled = True
             Me.dtpEnd1.Enabled = True
             Me.txtBeg1.Enabled = True
@@ -125,7 +124,7 @@ Public Class Sunday
             Me.txtEnd1.Enabled = False
             Me.cmbProfile1.Enabled = False
         End If
-        If SettingValues.Day(CInt(ViewDay)).Period2 = "Y" Then
+        If Me.ckbPeriod2.Checked Then
             Me.dtpBeg2.Enabled = True
             Me.dtpEnd2.Enabled = True
             Me.txtBeg2.Enabled = True
@@ -138,7 +137,7 @@ Public Class Sunday
             Me.txtEnd2.Enabled = False
             Me.cmbProfile2.Enabled = False
         End If
-        If SettingValues.Day(CInt(ViewDay)).Period3 = "Y" Then
+        If Me.ckbPeriod3.Checked Then
             Me.dtpBeg3.Enabled = True
             Me.dtpEnd3.Enabled = True
             Me.txtBeg3.Enabled = True

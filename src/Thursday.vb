@@ -130,8 +130,7 @@ Public Class Thursday
     End Sub
 
     ''' <summary>
-    ''' Period rows are enabled from the stored Period flags in SettingValues, not from the current
-    ''' state of the period check boxes.
+    ''' Period rows are enabled from the current state of the period check boxes.
     ''' </summary>
     Private Sub DayEnabled()
 
@@ -139,7 +138,7 @@ Public Class Thursday
         ckbPeriod2.Enabled = True
         ckbPeriod3.Enabled = True
 
-        If SettingValues.Day(ViewDay).Period1 = "Y" Then
+        If ckbPeriod1.Checked Then
             dtpBeg1.Enabled = True
             dtpEnd1.Enabled = True
             txtBeg1.Enabled = True
@@ -154,7 +153,7 @@ Public Class Thursday
         End If
 
 
-        If SettingValues.Day(ViewDay).Period2 = "Y" Then
+        If ckbPeriod2.Checked Then
             dtpBeg2.Enabled = True
             dtpEnd2.Enabled = True
             txtBeg2.Enabled = True
@@ -168,7 +167,7 @@ Public Class Thursday
             cmbProfile2.Enabled = False
         End If
 
-        If SettingValues.Day(ViewDay).Period3 = "Y" Then
+        If ckbPeriod3.Checked Then
             dtpBeg3.Enabled = True
             dtpEnd3.Enabled = True
             txtBeg3.Enabled = True

@@ -114,14 +114,14 @@ Public Class Tuesday
     End Sub
 
     ''' <summary>
-    ''' The period controls follow the Period flags stored in SettingValues, not the current check
-    ''' boxes. The three period check boxes themselves are always enabled.
+    ''' The period controls follow the current check boxes. The three period check boxes themselves
+    ''' are always enabled.
     ''' </summary>
     Private Sub DayEnabled()
         ckbPeriod1.Enabled = True
         ckbPeriod2.Enabled = True
         ckbPeriod3.Enabled = True
-        If SettingValues.Day(ViewDay).Period1 = "Y" Then
+        If ckbPeriod1.Checked Then
             dtpBeg1.Enabled = True
             dtpEnd1.Enabled = True
             txtBeg1.Enabled = True
@@ -134,7 +134,7 @@ Public Class Tuesday
             txtEnd1.Enabled = False
             cmbProfile1.Enabled = False
         End If
-        If SettingValues.Day(ViewDay).Period2 = "Y" Then
+        If ckbPeriod2.Checked Then
             dtpBeg2.Enabled = True
             dtpEnd2.Enabled = True
             txtBeg2.Enabled = True
@@ -147,7 +147,7 @@ Public Class Tuesday
             txtEnd2.Enabled = False
             cmbProfile2.Enabled = False
         End If
-        If SettingValues.Day(ViewDay).Period3 = "Y" Then
+        If ckbPeriod3.Checked Then
             dtpBeg3.Enabled = True
             dtpEnd3.Enabled = True
             txtBeg3.Enabled = True

@@ -132,15 +132,14 @@ Public Class Wednesday
     End Sub
 
     ''' <summary>
-    ''' Enable state comes from the saved Period flags, not the current checkboxes, so call this
-    ''' only when the two agree.
+    ''' Enable state comes from the current period checkboxes.
     ''' </summary>
     Private Sub DayEnabled()
         ckbPeriod1.Enabled = True
         ckbPeriod2.Enabled = True
         ckbPeriod3.Enabled = True
 
-        If SettingValues.Day(ViewDay).Period1 = "Y" Then
+        If ckbPeriod1.Checked Then
             dtpBeg1.Enabled = True
             dtpEnd1.Enabled = True
             txtBeg1.Enabled = True
@@ -154,7 +153,7 @@ Public Class Wednesday
             cmbProfile1.Enabled = False
         End If
 
-        If SettingValues.Day(ViewDay).Period2 = "Y" Then
+        If ckbPeriod2.Checked Then
             dtpBeg2.Enabled = True
             dtpEnd2.Enabled = True
             txtBeg2.Enabled = True
@@ -168,7 +167,7 @@ Public Class Wednesday
             cmbProfile2.Enabled = False
         End If
 
-        If SettingValues.Day(ViewDay).Period3 = "Y" Then
+        If ckbPeriod3.Checked Then
             dtpBeg3.Enabled = True
             dtpEnd3.Enabled = True
             txtBeg3.Enabled = True

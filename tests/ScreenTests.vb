@@ -86,6 +86,12 @@ Public Class ScreenTests
         Assert.False(thursday.cmbProfile1.Enabled)
         Assert.Equal("Outdoor", thursday.cmbProfile2.Text)
         Assert.Equal(Date.Today.AddMinutes(6 * 60 + 45), thursday.dtpBeg2.Value)
+        thursday.ckbPeriod2.Checked = False
+        thursday.ckbPeriod1.Checked = True
+        thursday.ckbOverride.Checked = False
+        thursday.ckbOverride.Checked = True
+        Assert.False(thursday.cmbProfile2.Enabled)
+        Assert.True(thursday.cmbProfile1.Enabled)
         thursday.MenuCancel.PerformClick()
         Assert.Equal("N", SettingValues.Day(4).Period1)
         setup.Dispose()
