@@ -191,7 +191,11 @@ Public Class Setup
                                 lblEndPM.Text = "AM"
                             End If
                         Case "FromNow"
+                            ' The index change recomputes the end from now, so the saved end read
+                            ' above is put back.
+                            Dim SavedEnd() As String = {lblEndDate.Text, lblEndTime.Text, lblEndPM.Text}
                             cmbFromNow.SelectedIndex = CInt(Entry)
+                            lblEndDate.Text = SavedEnd(0) : lblEndTime.Text = SavedEnd(1) : lblEndPM.Text = SavedEnd(2)
                         Case "Normal"
                             cmbNormal.SelectedIndex = CInt(Entry)
                         Case "Meeting"

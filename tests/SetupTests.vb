@@ -3,7 +3,9 @@ Public Class SetupTests
     <Fact>
     Public Sub LoadsSettingsFile()
         Dim root As String = NewPhone()
-        File.WriteAllLines(root & "/My Documents/Settings.txt", {"Automatic = N", "Busy = N", "Free = Y", "FromNow = 2",
+        Dim endDate As String = Date.Today.AddDays(5).ToShortDateString()
+        File.WriteAllLines(root & "/My Documents/Settings.txt", {"Automatic = N", "Busy = N", "Free = Y",
+            "EndDate = " & endDate, "EndTime = 03:07", "EndPM = Y", "FromNow = 2",
             "Normal = 1", "Meeting = 3", "Day = 3", "Override = Y", "Beg1 = 08:15", "Profile1 = 4", "Unlock = Y", "Code = 42"})
         Dim form As SmartProfile.Setup = OpenSetup()
         Assert.False(form.ckbAutomatic.Checked)
@@ -13,6 +15,9 @@ Public Class SetupTests
         Assert.False(SettingValues.Busy)
         Assert.True(SettingValues.Free)
         Assert.Equal(2, form.cmbFromNow.SelectedIndex)
+        Assert.Equal(endDate, SettingValues.EndDate)
+        Assert.Equal("03:07", SettingValues.EndTime)
+        Assert.True(SettingValues.EndPM)
         Assert.Equal("Silent", form.cmbNormal.Text)
         Assert.Equal(3, SettingValues.Meeting)
         Assert.Equal("Y", SettingValues.Day(3).UseDay)
