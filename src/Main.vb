@@ -506,13 +506,16 @@ Module Main
 
             If RecAppt Then
                 ReDim Preserve Recur(CountRecAppt)
-                ' Only Start, End, Subject, BusyStatus and Categories are kept in the stored copy.
+                ' Only Start, End, Subject, BusyStatus and Categories are kept in the stored copy. An
+                ' all-day item's End gets its extra day here, once, as GetAppt would add one to the
+                ' stored copy on every call.
                 Dim myAppt As New Appointment
                 myAppt.Start = tempAppt.Start
                 myAppt.End = tempAppt.End
                 myAppt.Subject = tempAppt.Subject
                 myAppt.BusyStatus = tempAppt.BusyStatus
                 myAppt.Categories = tempAppt.Categories
+                If tempAppt.AllDayEvent Then myAppt.End = myAppt.End.AddDays(1)
                 Recur(CountRecAppt) = myAppt
                 CountRecAppt += 1
             End If
@@ -690,7 +693,7 @@ Module Main
     End Function
 
     ''' <summary>
-    ''' SearchCats has the form "I=a/b/E=c/d/". An entry is tested only when a "/" follows it, and a
+    ''' SearchCats has the form "I=a/b/ E=c/d/". An entry is tested only when a "/" follows it, and a
     ''' category matches if the entry appears anywhere inside RecCats.
     ''' </summary>
     Private Function CheckCategories(ByVal RecCats As String, ByVal SearchCats As String) As Boolean
@@ -798,8 +801,8 @@ Module Main
 
         Returned = CeRunAppAtTime(AppName, tempSystime)
 
-        If Returned = False Then MessageBox.Show("App not set to wakeup: App=" & AppName & " Time=" & tempSystime.ToString, _
-                                                 "Main.GetAppt", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        If Returned = False Then MessageBox.Show("App not set to wakeup: App=" & AppName & " Time=" & WakeupTime.ToString, _
+                                                 "Main.RunAppAtTime", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
     End Sub
 
 #Region "Declarations"

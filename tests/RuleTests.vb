@@ -78,13 +78,18 @@ Public Class RuleTests
 
     <Fact>
     Public Sub AllDayItemsLastADayPastTheirEnd()
-        For Each allDay As Boolean In {True, False}
-            NewPhone(Appt(Date.Now.AddHours(-1), Date.Now.AddSeconds(1), more:="<AllDayEvent>" & allDay.ToString().ToLower() & "</AllDayEvent>"))
-            Dim form As SmartProfile.Setup = OpenSetup()
-            Assert.True(Search("", ""))
-            Threading.Thread.Sleep(1500)
-            Assert.Equal(allDay, Search("", ""))
-            form.Dispose()
+        ' A daily item from ten days back reaches the window only as a recurring copy.
+        For Each days As Integer In {0, 10}
+            For Each allDay As Boolean In {True, False}
+                NewPhone(Appt(Date.Now.AddHours(-1).AddDays(-days), Date.Now.AddSeconds(1).AddDays(-days), more:="<AllDayEvent>" &
+                    allDay.ToString().ToLower() & "</AllDayEvent><IsRecurring>" & (days > 0).ToString().ToLower() &
+                    "</IsRecurring><RecurrencePattern><RecurrenceType>Daily</RecurrenceType></RecurrencePattern>"))
+                Dim form As SmartProfile.Setup = OpenSetup()
+                Assert.True(Search("", ""))
+                Threading.Thread.Sleep(1500)
+                Assert.Equal(allDay, Search("", ""))
+                form.Dispose()
+            Next
         Next
     End Sub
 
