@@ -17,7 +17,7 @@ Public Class Friday
         InitializeComponent()
     End Sub
 
-    Private Sub Sunday_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Friday_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Items must exist before InitializeDay sets SelectedIndex. A stored profile outside 0 to
         ' 4 throws here.
         LoadProfiles()
@@ -191,7 +191,7 @@ Public Class Friday
         cmbProfile3.Enabled = False
 
     End Sub
-    Private Sub Setup_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
+    Private Sub Friday_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         Visible = True
         Dim DrawPen As New Pen(Color.Black)
         Dim Draw As Graphics = CreateGraphics()

@@ -10,7 +10,7 @@ Public Class Monday
     ''' </summary>
     Public ForBeg1, ForEnd1, ForBeg2, ForEnd2, ForBeg3, ForEnd3 As Boolean
 
-    Private Sub Sunday_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Monday_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' LoadProfiles must run before InitializeDay. Setting SelectedIndex on an empty combo box
         ' throws.
         LoadProfiles()
@@ -196,7 +196,7 @@ Public Class Monday
     ''' Draws a separator 6 pixels above each period's check box, from x = 8 to the right edge of
     ''' that period's profile combo.
     ''' </summary>
-    Private Sub Setup_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
+    Private Sub Monday_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         Visible = True
         Dim clrPen As New Pen(Color.Black)
         Dim myGraphics As Graphics = Me.CreateGraphics()

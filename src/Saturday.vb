@@ -26,7 +26,7 @@ Public Class Saturday
     ''' LoadProfiles must run before InitializeDay, because setting SelectedIndex needs the items to
     ''' be in the combos already.
     ''' </summary>
-    Private Sub Sunday_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Saturday_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         LoadProfiles()
         InitializeDay()
         ' This form is Saturday, so its own entry in the day menu is turned off.
@@ -220,7 +220,7 @@ Public Class Saturday
         cmbProfile3.Enabled = False
     End Sub
 
-    Private Sub Setup_Paint(ByVal sender As Object, _
+    Private Sub Saturday_Paint(ByVal sender As Object, _
         ByVal e As System.Windows.Forms.PaintEventArgs) _
         Handles MyBase.Paint
 

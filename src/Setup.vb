@@ -451,7 +451,7 @@ Public Class Setup
         End If
     End Sub
 
-    Private Sub ckbFromNow_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbFromNow.SelectedIndexChanged
+    Private Sub cmbFromNow_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbFromNow.SelectedIndexChanged
         SetFromNow()
     End Sub
 
@@ -917,7 +917,7 @@ Public Class Setup
         Return strStatus
     End Function
 
-    Private Sub Main_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub Setup_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         If Switched Then RunAppAtTime(WakeupProgram, Nothing)
         Pen.Dispose()
         l.Dispose()

@@ -171,7 +171,7 @@ Public Class Sunday
         Me.txtEnd3.Enabled = False
         Me.cmbProfile3.Enabled = False
     End Sub
-    Private Sub Setup_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
+    Private Sub Sunday_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         Me.Visible = True
         Dim P As Pen = New Pen(System.Drawing.Color.Black)
         Dim g As Graphics = Me.CreateGraphics()

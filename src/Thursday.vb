@@ -20,7 +20,7 @@ Public Class Thursday
     ''' LoadProfiles must run before InitializeDay. Setting SelectedIndex on a combo box with no
     ''' items throws.
     ''' </summary>
-    Private Sub Sunday_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Thursday_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         LoadProfiles()
         InitializeDay()
 
@@ -216,7 +216,7 @@ Public Class Thursday
     ''' period's combo box. The lines follow the controls' positions, so moving a control moves its
     ''' line.
     ''' </summary>
-    Private Sub Setup_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
+    Private Sub Thursday_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         Me.Visible = True
         Dim grfx As Graphics
         Dim penn As New Pen(Color.Black)

@@ -10,7 +10,7 @@ Public Class Tuesday
     ''' </summary>
     Public ForBeg1, ForEnd1, ForBeg2, ForEnd2, ForBeg3, ForEnd3 As Boolean
 
-    Private Sub Sunday_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub Tuesday_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' LoadProfiles must run first, because InitializeDay sets SelectedIndex and that needs the
         ' five items to be in the lists already.
         Call LoadProfiles()
@@ -183,7 +183,7 @@ Public Class Tuesday
         cmbProfile3.Enabled = False
     End Sub
 
-    Private Sub Setup_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
+    Private Sub Tuesday_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         Me.Visible = True
         Dim ThisPen As System.Drawing.Pen = New System.Drawing.Pen( _
             System.Drawing.Color.Black)

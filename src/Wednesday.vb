@@ -16,10 +16,7 @@ Public Class Wednesday
     Public ForBeg3 As Boolean
     Public ForEnd3 As Boolean
 
-    ''' <summary>
-    ''' Runs on this form's Load through Handles, so the method name plays no part.
-    ''' </summary>
-    Private Sub Sunday_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Wednesday_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Items must exist before InitializeDay sets SelectedIndex from settings. A stored profile
         ' index outside 0 to 4 throws here.
         LoadProfiles()
@@ -207,7 +204,7 @@ Public Class Wednesday
         cmbProfile3.Enabled = False
     End Sub
 
-    Private Sub Setup_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
+    Private Sub Wednesday_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         Me.Visible = True
         ' Separator lines are drawn 6 pixels above each period checkbox and run to the right edge
         ' of its profile combo.
