@@ -24,12 +24,12 @@ Public Class Friday
         InitializeDay()
         ' Stops the menu from opening this same day again.
         MenuFriday.Enabled = False
-        Main.SetInput(txtBeg1, 2)
-        Main.SetInput(txtEnd1, 2)
-        Main.SetInput(txtBeg2, 2)
-        Main.SetInput(txtEnd2, 2)
-        Main.SetInput(txtBeg3, 2)
-        Main.SetInput(txtEnd3, 2)
+        Main.SetInput(txtBeg1, EIM_NUMBERS)
+        Main.SetInput(txtEnd1, EIM_NUMBERS)
+        Main.SetInput(txtBeg2, EIM_NUMBERS)
+        Main.SetInput(txtEnd2, EIM_NUMBERS)
+        Main.SetInput(txtBeg3, EIM_NUMBERS)
+        Main.SetInput(txtEnd3, EIM_NUMBERS)
     End Sub
 
     Private Sub InitializeDay()

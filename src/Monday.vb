@@ -18,12 +18,12 @@ Public Class Monday
         ' The current day is disabled in the day menu, so this form cannot open another copy of
         ' itself.
         MenuMonday.Enabled = False
-        SetInput(txtBeg1, 2)
-        SetInput(txtEnd1, 2)
-        SetInput(txtBeg2, 2)
-        SetInput(txtEnd2, 2)
-        SetInput(txtBeg3, 2)
-        SetInput(txtEnd3, 2)
+        SetInput(txtBeg1, EIM_NUMBERS)
+        SetInput(txtEnd1, EIM_NUMBERS)
+        SetInput(txtBeg2, EIM_NUMBERS)
+        SetInput(txtEnd2, EIM_NUMBERS)
+        SetInput(txtBeg3, EIM_NUMBERS)
+        SetInput(txtEnd3, EIM_NUMBERS)
     End Sub
 
     ''' <summary>

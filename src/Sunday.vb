@@ -18,12 +18,12 @@ Public Class Sunday
         ' This screen's own day is disabled in the day menu.
         MenuSunday.Enabled = False 'stops from being pressed since you are already here
         'handle time entry formatiing
-        SetInput(Me.txtBeg1, 2)
-        SetInput(Me.txtEnd1, 2)
-        SetInput(Me.txtBeg2, 2)
-        SetInput(Me.txtEnd2, 2)
-        SetInput(Me.txtBeg3, 2)
-        SetInput(Me.txtEnd3, 2)
+        SetInput(Me.txtBeg1, EIM_NUMBERS)
+        SetInput(Me.txtEnd1, EIM_NUMBERS)
+        SetInput(Me.txtBeg2, EIM_NUMBERS)
+        SetInput(Me.txtEnd2, EIM_NUMBERS)
+        SetInput(Me.txtBeg3, EIM_NUMBERS)
+        SetInput(Me.txtEnd3, EIM_NUMBERS)
     End Sub
     Private Sub InitializeDay()
         ' Setting Checked to its current value raises no CheckStateChanged. The default is

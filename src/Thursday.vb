@@ -27,12 +27,12 @@ Public Class Thursday
         ' The current day cannot be chosen from its own Day Selection menu.
         MenuThursday.Enabled = False
 
-        SetInput(txtBeg1, 2)
-        SetInput(txtEnd1, 2)
-        SetInput(txtBeg2, 2)
-        SetInput(txtEnd2, 2)
-        SetInput(txtBeg3, 2)
-        SetInput(txtEnd3, 2)
+        SetInput(txtBeg1, EIM_NUMBERS)
+        SetInput(txtEnd1, EIM_NUMBERS)
+        SetInput(txtBeg2, EIM_NUMBERS)
+        SetInput(txtEnd2, EIM_NUMBERS)
+        SetInput(txtBeg3, EIM_NUMBERS)
+        SetInput(txtEnd3, EIM_NUMBERS)
 
     End Sub
 

@@ -17,12 +17,12 @@ Public Class Tuesday
         Call InitializeDay()
         ' The day being shown cannot be picked again from its own menu.
         MenuTuesday.Enabled = False
-        Call SetInput(txtBeg1, 2)
-        Call SetInput(txtEnd1, 2)
-        Call SetInput(txtBeg2, 2)
-        Call SetInput(txtEnd2, 2)
-        Call SetInput(txtBeg3, 2)
-        Call SetInput(txtEnd3, 2)
+        Call SetInput(txtBeg1, EIM_NUMBERS)
+        Call SetInput(txtEnd1, EIM_NUMBERS)
+        Call SetInput(txtBeg2, EIM_NUMBERS)
+        Call SetInput(txtEnd2, EIM_NUMBERS)
+        Call SetInput(txtBeg3, EIM_NUMBERS)
+        Call SetInput(txtEnd3, EIM_NUMBERS)
     End Sub
 
     ''' <summary>
