@@ -30,56 +30,56 @@ Public Class Sunday
         ' unchecked, so DayEnabled or DayUnEnabled is called here directly to set the controls in
         ' every case. The override box is set before the period boxes because their handlers read
         ' ckbOverride.Checked.
-        If SettingValues.Day(CInt(ViewDay)).UseDay = "Y" Then
+        If SettingValues.Day(ViewDay).UseDay = "Y" Then
             ckbOverride.Checked = True
             DayEnabled()
         Else
             ckbOverride.Checked = False
             DayUnEnabled()
         End If
-        If SettingValues.Day(CInt(ViewDay)).Period1 = "Y" Then
+        If SettingValues.Day(ViewDay).Period1 = "Y" Then
             ckbPeriod1.Checked = True
         Else
             ckbPeriod1.Checked = False
         End If
-        If SettingValues.Day(CInt(ViewDay)).Period2 = "Y" Then
+        If SettingValues.Day(ViewDay).Period2 = "Y" Then
             ckbPeriod2.Checked = True
         Else
             ckbPeriod2.Checked = False
         End If
-        If SettingValues.Day(CInt(ViewDay)).Period3 = "Y" Then
+        If SettingValues.Day(ViewDay).Period3 = "Y" Then
             ckbPeriod3.Checked = True
         Else
             ckbPeriod3.Checked = False
         End If
-        Dim MinuteCount, secondcount As Double
+        Dim HourMinutes, Minutes As Double
         ' Stored times are "HH:mm". Characters 1-2 are hours and 4-5 are minutes, and both are
         ' added as minutes from midnight. For example "07:30" gives 7*60 + 30 = 450 minutes, which
         ' is 07:30 today. Val gives 0 for text that is not a number, so an empty or malformed time
         ' shows as 00:00.
-        MinuteCount = Val(Mid(SettingValues.Day(CInt(ViewDay)).BegTime1, 1, 2)) * 60
-        secondcount = Val(Mid(SettingValues.Day(CInt(ViewDay)).BegTime1, 4, 2))
-        Me.dtpBeg1.Value = DateTime.Now.Date.AddMinutes(MinuteCount + secondcount)
-        MinuteCount = Val(Mid(SettingValues.Day(CInt(ViewDay)).EndTime1, 1, 2)) * 60
-        secondcount = Val(Mid(SettingValues.Day(CInt(ViewDay)).EndTime1, 4, 2))
-        Me.dtpEnd1.Value = DateTime.Now.Date.AddMinutes(MinuteCount + secondcount)
+        HourMinutes = Val(Mid(SettingValues.Day(ViewDay).BegTime1, 1, 2)) * 60
+        Minutes = Val(Mid(SettingValues.Day(ViewDay).BegTime1, 4, 2))
+        Me.dtpBeg1.Value = DateTime.Now.Date.AddMinutes(HourMinutes + Minutes)
+        HourMinutes = Val(Mid(SettingValues.Day(ViewDay).EndTime1, 1, 2)) * 60
+        Minutes = Val(Mid(SettingValues.Day(ViewDay).EndTime1, 4, 2))
+        Me.dtpEnd1.Value = DateTime.Now.Date.AddMinutes(HourMinutes + Minutes)
         ' The stored profile is an index into the combo items, so it must lie in 0 to 4, and the
         ' order of items in LoadProfiles must not change.
-        Me.cmbProfile1.SelectedIndex = CInt(SettingValues.Day(CInt(ViewDay)).Profile1)
-        MinuteCount = Val(Mid(SettingValues.Day(CInt(ViewDay)).BegTime2, 1, 2)) * 60
-        secondcount = Val(Mid(SettingValues.Day(CInt(ViewDay)).BegTime2, 4, 2))
-        Me.dtpBeg2.Value = DateTime.Now.Date.AddMinutes(MinuteCount + secondcount)
-        MinuteCount = Val(Mid(SettingValues.Day(CInt(ViewDay)).EndTime2, 1, 2)) * 60
-        secondcount = Val(Mid(SettingValues.Day(CInt(ViewDay)).EndTime2, 4, 2))
-        Me.dtpEnd2.Value = DateTime.Now.Date.AddMinutes(MinuteCount + secondcount)
-        Me.cmbProfile2.SelectedIndex = CInt(SettingValues.Day(CInt(ViewDay)).Profile2)
-        MinuteCount = Val(Mid(SettingValues.Day(CInt(ViewDay)).BegTime3, 1, 2)) * 60
-        secondcount = Val(Mid(SettingValues.Day(CInt(ViewDay)).BegTime3, 4, 2))
-        Me.dtpBeg3.Value = DateTime.Now.Date.AddMinutes(MinuteCount + secondcount)
-        MinuteCount = Val(Mid(SettingValues.Day(CInt(ViewDay)).EndTime3, 1, 2)) * 60
-        secondcount = Val(Mid(SettingValues.Day(CInt(ViewDay)).EndTime3, 4, 2))
-        Me.dtpEnd3.Value = DateTime.Now.Date.AddMinutes(MinuteCount + secondcount)
-        Me.cmbProfile3.SelectedIndex = CInt(SettingValues.Day(CInt(ViewDay)).Profile3)
+        Me.cmbProfile1.SelectedIndex = SettingValues.Day(ViewDay).Profile1
+        HourMinutes = Val(Mid(SettingValues.Day(ViewDay).BegTime2, 1, 2)) * 60
+        Minutes = Val(Mid(SettingValues.Day(ViewDay).BegTime2, 4, 2))
+        Me.dtpBeg2.Value = DateTime.Now.Date.AddMinutes(HourMinutes + Minutes)
+        HourMinutes = Val(Mid(SettingValues.Day(ViewDay).EndTime2, 1, 2)) * 60
+        Minutes = Val(Mid(SettingValues.Day(ViewDay).EndTime2, 4, 2))
+        Me.dtpEnd2.Value = DateTime.Now.Date.AddMinutes(HourMinutes + Minutes)
+        Me.cmbProfile2.SelectedIndex = SettingValues.Day(ViewDay).Profile2
+        HourMinutes = Val(Mid(SettingValues.Day(ViewDay).BegTime3, 1, 2)) * 60
+        Minutes = Val(Mid(SettingValues.Day(ViewDay).BegTime3, 4, 2))
+        Me.dtpBeg3.Value = DateTime.Now.Date.AddMinutes(HourMinutes + Minutes)
+        HourMinutes = Val(Mid(SettingValues.Day(ViewDay).EndTime3, 1, 2)) * 60
+        Minutes = Val(Mid(SettingValues.Day(ViewDay).EndTime3, 4, 2))
+        Me.dtpEnd3.Value = DateTime.Now.Date.AddMinutes(HourMinutes + Minutes)
+        Me.cmbProfile3.SelectedIndex = SettingValues.Day(ViewDay).Profile3
     End Sub
     ''' <summary>
     ''' The three combos get the same five items in the same order. The index is what is stored, so
@@ -201,36 +201,36 @@ Public Class Sunday
     End Sub
     Private Sub SavetoStructure()
         If Me.ckbOverride.Checked Then
-            SettingValues.Day(CInt(ViewDay)).UseDay = "Y"
+            SettingValues.Day(ViewDay).UseDay = "Y"
         Else
-            SettingValues.Day(CInt(ViewDay)).UseDay = "N"
+            SettingValues.Day(ViewDay).UseDay = "N"
         End If
         If Me.ckbPeriod1.Checked Then
-            SettingValues.Day(CInt(ViewDay)).Period1 = "Y"
+            SettingValues.Day(ViewDay).Period1 = "Y"
         Else
-            SettingValues.Day(CInt(ViewDay)).Period1 = "N"
+            SettingValues.Day(ViewDay).Period1 = "N"
         End If
         If Me.ckbPeriod2.Checked Then
-            SettingValues.Day(CInt(ViewDay)).Period2 = "Y"
+            SettingValues.Day(ViewDay).Period2 = "Y"
         Else
-            SettingValues.Day(CInt(ViewDay)).Period2 = "N"
+            SettingValues.Day(ViewDay).Period2 = "N"
         End If
         If Me.ckbPeriod3.Checked Then
-            SettingValues.Day(CInt(ViewDay)).Period3 = "Y"
+            SettingValues.Day(ViewDay).Period3 = "Y"
         Else
-            SettingValues.Day(CInt(ViewDay)).Period3 = "N"
+            SettingValues.Day(ViewDay).Period3 = "N"
         End If
         ' The "0#" format pads to two digits, so 7:05 is stored as "07:05". This keeps the fixed
         ' positions that InitializeDay reads with Mid.
-        SettingValues.Day(CInt(ViewDay)).BegTime1 = Me.dtpBeg1.Value.Hour.ToString("0#") & ":" & Me.dtpBeg1.Value.Minute.ToString("0#")
-        SettingValues.Day(CInt(ViewDay)).EndTime1 = Me.dtpEnd1.Value.Hour.ToString("0#") & ":" & Me.dtpEnd1.Value.Minute.ToString("0#")
-        SettingValues.Day(CInt(ViewDay)).Profile1 = Me.cmbProfile1.SelectedIndex
-        SettingValues.Day(CInt(ViewDay)).BegTime2 = Me.dtpBeg2.Value.Hour.ToString("0#") & ":" & Me.dtpBeg2.Value.Minute.ToString("0#")
-        SettingValues.Day(CInt(ViewDay)).EndTime2 = Me.dtpEnd2.Value.Hour.ToString("0#") & ":" & Me.dtpEnd2.Value.Minute.ToString("0#")
-        SettingValues.Day(CInt(ViewDay)).Profile2 = Me.cmbProfile2.SelectedIndex
-        SettingValues.Day(CInt(ViewDay)).BegTime3 = Me.dtpBeg3.Value.Hour.ToString("0#") & ":" & Me.dtpBeg3.Value.Minute.ToString("0#")
-        SettingValues.Day(CInt(ViewDay)).EndTime3 = Me.dtpEnd3.Value.Hour.ToString("0#") & ":" & Me.dtpEnd3.Value.Minute.ToString("0#")
-        SettingValues.Day(CInt(ViewDay)).Profile3 = Me.cmbProfile3.SelectedIndex
+        SettingValues.Day(ViewDay).BegTime1 = Me.dtpBeg1.Value.Hour.ToString("0#") & ":" & Me.dtpBeg1.Value.Minute.ToString("0#")
+        SettingValues.Day(ViewDay).EndTime1 = Me.dtpEnd1.Value.Hour.ToString("0#") & ":" & Me.dtpEnd1.Value.Minute.ToString("0#")
+        SettingValues.Day(ViewDay).Profile1 = Me.cmbProfile1.SelectedIndex
+        SettingValues.Day(ViewDay).BegTime2 = Me.dtpBeg2.Value.Hour.ToString("0#") & ":" & Me.dtpBeg2.Value.Minute.ToString("0#")
+        SettingValues.Day(ViewDay).EndTime2 = Me.dtpEnd2.Value.Hour.ToString("0#") & ":" & Me.dtpEnd2.Value.Minute.ToString("0#")
+        SettingValues.Day(ViewDay).Profile2 = Me.cmbProfile2.SelectedIndex
+        SettingValues.Day(ViewDay).BegTime3 = Me.dtpBeg3.Value.Hour.ToString("0#") & ":" & Me.dtpBeg3.Value.Minute.ToString("0#")
+        SettingValues.Day(ViewDay).EndTime3 = Me.dtpEnd3.Value.Hour.ToString("0#") & ":" & Me.dtpEnd3.Value.Minute.ToString("0#")
+        SettingValues.Day(ViewDay).Profile3 = Me.cmbProfile3.SelectedIndex
     End Sub
     Private Sub ckbPeriod1_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ckbPeriod1.CheckedChanged
         ' A period's controls are editable only while both its own box and the day override are
