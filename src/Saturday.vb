@@ -77,37 +77,37 @@ Public Class Saturday
         ' Stored times are "HH:mm" strings, so the hour is at positions 1-2 and the minute at 4-5.
         ' For example, "07:45" gives 7*60 + 45 = 465 minutes, which shows as 07:45. An empty or
         ' non-numeric part gives 0 through Val.
-        Dim Min As Double = Val(Mid$(Main.SettingValues.Day(ViewDay).BegTime1, 1, 2)) * 60
-        Dim Sec As Double = Val(Mid$(Main.SettingValues.Day(ViewDay).BegTime1, 4, 2))
+        Dim HourMinutes As Double = Val(Mid$(Main.SettingValues.Day(ViewDay).BegTime1, 1, 2)) * 60
+        Dim Minutes As Double = Val(Mid$(Main.SettingValues.Day(ViewDay).BegTime1, 4, 2))
         ' Only the hour and minute are ever saved back, so today's date is just a base. An hour
         ' above 23 rolls into the next day and shows as the wrapped time.
-        dtpBeg1.Value = DateTime.Now.Date.AddMinutes(Min + Sec)
+        dtpBeg1.Value = DateTime.Now.Date.AddMinutes(HourMinutes + Minutes)
 
-        Min = Val(Mid$(Main.SettingValues.Day(ViewDay).EndTime1, 1, 2)) * 60
-        Sec = Val(Mid$(Main.SettingValues.Day(ViewDay).EndTime1, 4, 2))
-        dtpEnd1.Value = DateTime.Now.Date.AddMinutes(Min + Sec)
+        HourMinutes = Val(Mid$(Main.SettingValues.Day(ViewDay).EndTime1, 1, 2)) * 60
+        Minutes = Val(Mid$(Main.SettingValues.Day(ViewDay).EndTime1, 4, 2))
+        dtpEnd1.Value = DateTime.Now.Date.AddMinutes(HourMinutes + Minutes)
 
         ' The stored value is an index into the combo items. A value outside 0-4 makes the
         ' SelectedIndex setter throw.
         cmbProfile1.SelectedIndex = Main.SettingValues.Day(ViewDay).Profile1
 
-        Min = Val(Mid$(Main.SettingValues.Day(ViewDay).BegTime2, 1, 2)) * 60
-        Sec = Val(Mid$(Main.SettingValues.Day(ViewDay).BegTime2, 4, 2))
-        dtpBeg2.Value = DateTime.Now.Date.AddMinutes(Min + Sec)
+        HourMinutes = Val(Mid$(Main.SettingValues.Day(ViewDay).BegTime2, 1, 2)) * 60
+        Minutes = Val(Mid$(Main.SettingValues.Day(ViewDay).BegTime2, 4, 2))
+        dtpBeg2.Value = DateTime.Now.Date.AddMinutes(HourMinutes + Minutes)
 
-        Min = Val(Mid$(Main.SettingValues.Day(ViewDay).EndTime2, 1, 2)) * 60
-        Sec = Val(Mid$(Main.SettingValues.Day(ViewDay).EndTime2, 4, 2))
-        dtpEnd2.Value = DateTime.Now.Date.AddMinutes(Min + Sec)
+        HourMinutes = Val(Mid$(Main.SettingValues.Day(ViewDay).EndTime2, 1, 2)) * 60
+        Minutes = Val(Mid$(Main.SettingValues.Day(ViewDay).EndTime2, 4, 2))
+        dtpEnd2.Value = DateTime.Now.Date.AddMinutes(HourMinutes + Minutes)
 
         cmbProfile2.SelectedIndex = Main.SettingValues.Day(ViewDay).Profile2
 
-        Min = Val(Mid$(Main.SettingValues.Day(ViewDay).BegTime3, 1, 2)) * 60
-        Sec = Val(Mid$(Main.SettingValues.Day(ViewDay).BegTime3, 4, 2))
-        dtpBeg3.Value = DateTime.Now.Date.AddMinutes(Min + Sec)
+        HourMinutes = Val(Mid$(Main.SettingValues.Day(ViewDay).BegTime3, 1, 2)) * 60
+        Minutes = Val(Mid$(Main.SettingValues.Day(ViewDay).BegTime3, 4, 2))
+        dtpBeg3.Value = DateTime.Now.Date.AddMinutes(HourMinutes + Minutes)
 
-        Min = Val(Mid$(Main.SettingValues.Day(ViewDay).EndTime3, 1, 2)) * 60
-        Sec = Val(Mid$(Main.SettingValues.Day(ViewDay).EndTime3, 4, 2))
-        dtpEnd3.Value = DateTime.Now.Date.AddMinutes(Min + Sec)
+        HourMinutes = Val(Mid$(Main.SettingValues.Day(ViewDay).EndTime3, 1, 2)) * 60
+        Minutes = Val(Mid$(Main.SettingValues.Day(ViewDay).EndTime3, 4, 2))
+        dtpEnd3.Value = DateTime.Now.Date.AddMinutes(HourMinutes + Minutes)
 
         cmbProfile3.SelectedIndex = Main.SettingValues.Day(ViewDay).Profile3
 
