@@ -383,8 +383,7 @@ Module Main
         TextHwnd = GetCapture()
         Field.Capture = False
         TextHwnd = GetWindow(TextHwnd, GW_CHILD)
-        Dim ReturnCode As Integer
-        ReturnCode = SendMessage(TextHwnd, EM_SETINPUTMODE, 0, CInt(Mode))
+        SendMessage(TextHwnd, EM_SETINPUTMODE, 0, Mode)
 
     End Sub
 
