@@ -529,7 +529,7 @@ Module Main
     ''' </summary>
     Private Function ProcessRecur(ByRef appt As Appointment) As Boolean
 
-        Dim PattenEndDate As Date = appt.RecurrencePattern.PatternEndDate
+        Dim PatternEndDate As Date = appt.RecurrencePattern.PatternEndDate
         Dim NotValid As Boolean
 
         Select Case appt.RecurrencePattern.RecurrenceType
@@ -570,7 +570,7 @@ Module Main
         End Select
 
         If Not appt.RecurrencePattern.NoEndDate Then
-            appt.RecurrencePattern.PatternEndDate = PattenEndDate
+            appt.RecurrencePattern.PatternEndDate = PatternEndDate
             ' Past the pattern end, the item is moved back a year, which keeps it outside the
             ' two-day window, and stepping stops.
             If appt.Start > appt.RecurrencePattern.PatternEndDate Then
@@ -621,7 +621,7 @@ Module Main
     ''' days, so the duration is kept.
     ''' </summary>
     Private Sub SetDayofWeek(ByRef appt As Appointment)
-        Dim ourmonth As Integer
+        Dim ourweek As Integer
         Dim numweeks As Double
         Dim FoundGoodDay As Boolean
         Dim tempbegdate As Date = appt.Start
@@ -653,11 +653,11 @@ Module Main
             ' Instance of 2 moves Start back 7 days.
             numweeks = appt.Start.Day / 7
             If numweeks <> Int(numweeks) Then
-                ourmonth = CInt(Int(numweeks + 1))
+                ourweek = CInt(Int(numweeks + 1))
             Else
-                ourmonth = CInt(Int(numweeks))
+                ourweek = CInt(Int(numweeks))
             End If
-            appt.Start = appt.Start.AddDays(((appt.RecurrencePattern.Instance) - ourmonth) * 7)
+            appt.Start = appt.Start.AddDays(((appt.RecurrencePattern.Instance) - ourweek) * 7)
             If appt.Start.Month <> tempbegdate.Month Then
                 ' A shift that leaves the original month and lands later is pulled back one week.
                 If appt.Start > tempbegdate Then appt.Start = appt.Start.AddDays(-7)
