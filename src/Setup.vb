@@ -20,7 +20,7 @@ Public Class Setup
     Public FullStartDate As Date
     Public FullEndDate As Date
     Public Pen As Pen
-    Public l As Graphics
+    Public Graphics As Graphics
     Public CurrentProfile As String
     Public Switched As Boolean
     Public WakeupDateTime As Date
@@ -531,14 +531,14 @@ Public Class Setup
                 End If
                 FullEndDate = SettingValues.EndDate & " " & SettingValues.EndTime & " " & sAMPM
                 pStartDate = Now
-                Dim SmartProfileMeetingText As String, FullStartText As String, FullEndText As String
-                SmartProfileMeetingText = pStartDate.ToString("yyyy/MM/dd HH:mm:ss")
+                Dim NowText As String, FullStartText As String, FullEndText As String
+                NowText = pStartDate.ToString("yyyy/MM/dd HH:mm:ss")
                 FullStartText = FullStartDate.ToString("yyyy/MM/dd HH:mm:ss")
                 FullEndText = FullEndDate.ToString("yyyy/MM/dd HH:mm:ss")
                 ' The three values are compared as "yyyy/MM/dd HH:mm:ss" text. Every field is
                 ' fixed width and zero-padded, so text order matches time order; 09:05:00 sorts
                 ' before 10:00:00. Any format change must keep that property.
-                If SmartProfileMeetingText > FullStartText And SmartProfileMeetingText <= FullEndText And Switched = False Then
+                If NowText > FullStartText And NowText <= FullEndText And Switched = False Then
                     ' Start Meeting mode
                     ProfileName = cmbMeeting.Items(SettingValues.Meeting)
                     Switched = True
@@ -546,7 +546,7 @@ Public Class Setup
                     SaveProfile(cmbNormal.Items(SettingValues.Normal))
                     RunAppAtTime(WakeupProgram, FullEndDate)
                 End If
-                If SmartProfileMeetingText > FullEndText And Switched = True Then
+                If NowText > FullEndText And Switched = True Then
                     ' End Meeting mode
                     Switched = False
                     Exit Sub
@@ -870,9 +870,9 @@ Public Class Setup
     ''' </summary>
     Private Sub GetCategories(ByRef Cat As String) '_______________________ Get categories to use in searching the appointment database
         Dim sline As String, IntCat As String = "", ExtCat As String = ""
-        Dim FileType As String = Path & "\My Documents\SelCats.txt"
-        If File.Exists(FileType) Then
-            Dim objReader As New StreamReader(FileType)
+        Dim FileName As String = Path & "\My Documents\SelCats.txt"
+        If File.Exists(FileName) Then
+            Dim objReader As New StreamReader(FileName)
             sline = objReader.ReadLine() ' ____________________________________ Normally read categories from file
             Do Until sline Is Nothing
                 If Mid(sline, 1, 1) = "I" Then
@@ -920,7 +920,7 @@ Public Class Setup
     Private Sub Setup_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         If Switched Then RunAppAtTime(WakeupProgram, Nothing)
         Pen.Dispose()
-        l.Dispose()
+        Graphics.Dispose()
         Timer1.Dispose()
         globalOutSession.Dispose()
         Exit Sub
@@ -940,31 +940,30 @@ Public Class Setup
     ''' "9:05".
     ''' </summary>
     Private Function GetCurrentTime(ByVal Dt As Date, ByRef PM As Boolean) As String '_________________________ Build time value (hour:minutes AM or PM)
-        Dim a As String, b As String, c As String
+        Dim sHour As String, sMinute As String
         PM = False
-        a = Dt.Hour.ToString '_____________________________________________ Get hour
-        b = Dt.Minute.ToString("00") '_____________________________________ Get minutes
-        If CInt(a) > 12 Then
-            a = Format(CInt(a) - 12, "00")
+        sHour = Dt.Hour.ToString '_____________________________________________ Get hour
+        sMinute = Dt.Minute.ToString("00") '_____________________________________ Get minutes
+        If CInt(sHour) > 12 Then
+            sHour = Format(CInt(sHour) - 12, "00")
             PM = True
         End If
-        If a = 12 Then
+        If sHour = 12 Then
             PM = True
         End If
-        c = a & ":" & b
-        Return c
+        Return sHour & ":" & sMinute
     End Function
 
     Private Sub Setup_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         Me.Visible = True
         Pen = New Pen(Color.Black)
-        l = Me.CreateGraphics
+        Graphics = Me.CreateGraphics
         ' The separators sit 4 pixels above the Startup checkbox and 8 above the Normal label.
         ' Both reach the right edge of cmbNormal.
-        l.DrawLine(Pen, 8, ckbActiveStartup.Top - 4, cmbNormal.Right, ckbActiveStartup.Top - 4)
-        l.DrawLine(Pen, 8, lblNormal.Top - 8, cmbNormal.Right, lblNormal.Top - 8)
+        Graphics.DrawLine(Pen, 8, ckbActiveStartup.Top - 4, cmbNormal.Right, ckbActiveStartup.Top - 4)
+        Graphics.DrawLine(Pen, 8, lblNormal.Top - 8, cmbNormal.Right, lblNormal.Top - 8)
         Pen.Dispose()
-        l.Dispose()
+        Graphics.Dispose()
     End Sub
 
     ''' <summary>
@@ -1003,10 +1002,10 @@ Public Class Setup
     ''' compared as "Loud", so choosing Outdoor counts as switched whenever Loud is active.
     ''' </summary>
     Private Function CheckActiveProfile(ByVal Profile As String) As Boolean
-        Dim rkLocTest As Microsoft.Win32.RegistryKey, ActiveProfile As String, value As Boolean
-        rkLocTest = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("ControlPanel\\Profiles")
-        ActiveProfile = rkLocTest.GetValue("ActiveProfile")
-        rkLocTest.Close()
+        Dim rkProfiles As Microsoft.Win32.RegistryKey, ActiveProfile As String, value As Boolean
+        rkProfiles = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("ControlPanel\\Profiles")
+        ActiveProfile = rkProfiles.GetValue("ActiveProfile")
+        rkProfiles.Close()
         If Profile = "Outdoor" Then Profile = "Loud"
         If Profile = ActiveProfile Then
             value = True
