@@ -254,7 +254,7 @@ Partial Public Class Categories
         myNewInclude.Selected = " "
         Include(SkipIndex) = myNewInclude
         myNewExclude = New ExcludeClass()
-        myNewExclude.Desc = CType("No Categories", String)
+        myNewExclude.Desc = "No Categories"
         myNewExclude.Selected = " "
         Exclude(SkipIndex) = myNewExclude
         SkipIndex = SkipIndex + 1
@@ -365,23 +365,21 @@ Partial Public Class Categories
         Do
             Dim L As Integer = iStart
             Dim R As Integer = iEnd
-            Dim strMiddle As New IncludeClass
-            strMiddle = Include((iEnd + iStart) \ 2)
+            Dim Middle As IncludeClass = Include((iEnd + iStart) \ 2)
             Do
                 ' The String comparison uses VB's default binary compare, so the order is
                 ' case-sensitive by character code. For example, "Zoo" sorts before "apple".
-                Do While Include(L).Desc < strMiddle.Desc
+                Do While Include(L).Desc < Middle.Desc
                     L = L + 1
                 Loop
-                Do While Include(R).Desc > strMiddle.Desc
+                Do While Include(R).Desc > Middle.Desc
                     R = R - 1
                 Loop
                 If L > R Then Exit Do
                 If L < R Then
-                    Dim strTemp As New IncludeClass
-                    strTemp = Include(L)
+                    Dim Temp As IncludeClass = Include(L)
                     Include(L) = Include(R)
-                    Include(R) = strTemp
+                    Include(R) = Temp
                 End If
                 L = L + 1
                 R = R - 1
@@ -414,21 +412,19 @@ Partial Public Class Categories
         Do
             Dim L As Integer = iStart
             Dim R As Integer = iEnd
-            Dim strMiddle As New ExcludeClass
-            strMiddle = Exclude((iEnd + iStart) \ 2)
+            Dim Middle As ExcludeClass = Exclude((iEnd + iStart) \ 2)
             Do
-                Do While Exclude(L).Desc < strMiddle.Desc
+                Do While Exclude(L).Desc < Middle.Desc
                     L = L + 1
                 Loop
-                Do While Exclude(R).Desc > strMiddle.Desc
+                Do While Exclude(R).Desc > Middle.Desc
                     R = R - 1
                 Loop
                 If L > R Then Exit Do
                 If L < R Then
-                    Dim strTemp As New ExcludeClass
-                    strTemp = Exclude(L)
+                    Dim Temp As ExcludeClass = Exclude(L)
                     Exclude(L) = Exclude(R)
-                    Exclude(R) = strTemp
+                    Exclude(R) = Temp
                 End If
                 L = L + 1
                 R = R - 1
