@@ -195,7 +195,7 @@ Partial Public Class Categories
     End Sub
 
     Private Sub LoadCategories()
-        Dim index, SkipIndex As Short
+        Dim index, CatCount As Short
         Dim IncInd As Short
         Dim CatArray() As String = Nothing
         Dim NewApp As Appointment = Nothing
@@ -207,7 +207,7 @@ Partial Public Class Categories
         Dim myNewExclude As ExcludeClass
 
         ' Read in the calendar items to create the lists of categories
-        SkipIndex = 0
+        CatCount = 0
         Cursor.Current = Cursors.WaitCursor
         Include = Nothing
         Exclude = Nothing
@@ -231,33 +231,33 @@ Partial Public Class Categories
                     End If
                     If Not (found) Then
                         ' expand the arrays to allow in the categories element
-                        ReDim Preserve Include(SkipIndex)
-                        ReDim Preserve Exclude(SkipIndex)
+                        ReDim Preserve Include(CatCount)
+                        ReDim Preserve Exclude(CatCount)
                         myNewInclude = New IncludeClass()
                         myNewInclude.Desc = CatArray(index)
                         myNewInclude.Selected = " "
-                        Include(SkipIndex) = myNewInclude
+                        Include(CatCount) = myNewInclude
                         myNewExclude = New ExcludeClass()
                         myNewExclude.Desc = CatArray(index)
                         myNewExclude.Selected = " "
-                        Exclude(SkipIndex) = myNewExclude
-                        SkipIndex = SkipIndex + 1
+                        Exclude(CatCount) = myNewExclude
+                        CatCount = CatCount + 1
                     End If
                 Next index
             End If
         Next
         ' add in entries for no categories
-        ReDim Preserve Include(SkipIndex)
-        ReDim Preserve Exclude(SkipIndex)
+        ReDim Preserve Include(CatCount)
+        ReDim Preserve Exclude(CatCount)
         myNewInclude = New IncludeClass()
         myNewInclude.Desc = ("No Categories")
         myNewInclude.Selected = " "
-        Include(SkipIndex) = myNewInclude
+        Include(CatCount) = myNewInclude
         myNewExclude = New ExcludeClass()
         myNewExclude.Desc = "No Categories"
         myNewExclude.Selected = " "
-        Exclude(SkipIndex) = myNewExclude
-        SkipIndex = SkipIndex + 1
+        Exclude(CatCount) = myNewExclude
+        CatCount = CatCount + 1
 
         myAppointments.Dispose()
         mySession.Dispose()
