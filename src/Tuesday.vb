@@ -236,16 +236,16 @@ Public Class Tuesday
 
         ' ToString("0#") pads to two digits, for example 7 becomes "07". This keeps the "HH:mm"
         ' layout that InitializeDay reads back by position.
-        SettingValues.Day(ViewDay).BegTime1 = CStr(dtpBeg1.Value.Hour.ToString("0#")) & ":" & CStr(dtpBeg1.Value.Minute.ToString("0#"))
-        SettingValues.Day(ViewDay).EndTime1 = CStr(dtpEnd1.Value.Hour.ToString("0#")) & ":" & CStr(dtpEnd1.Value.Minute.ToString("0#"))
+        SettingValues.Day(ViewDay).BegTime1 = dtpBeg1.Value.Hour.ToString("0#") & ":" & dtpBeg1.Value.Minute.ToString("0#")
+        SettingValues.Day(ViewDay).EndTime1 = dtpEnd1.Value.Hour.ToString("0#") & ":" & dtpEnd1.Value.Minute.ToString("0#")
         SettingValues.Day(ViewDay).Profile1 = cmbProfile1.SelectedIndex
 
-        SettingValues.Day(ViewDay).BegTime2 = CStr(dtpBeg2.Value.Hour.ToString("0#")) & ":" & CStr(dtpBeg2.Value.Minute.ToString("0#"))
-        SettingValues.Day(ViewDay).EndTime2 = CStr(dtpEnd2.Value.Hour.ToString("0#")) & ":" & CStr(dtpEnd2.Value.Minute.ToString("0#"))
+        SettingValues.Day(ViewDay).BegTime2 = dtpBeg2.Value.Hour.ToString("0#") & ":" & dtpBeg2.Value.Minute.ToString("0#")
+        SettingValues.Day(ViewDay).EndTime2 = dtpEnd2.Value.Hour.ToString("0#") & ":" & dtpEnd2.Value.Minute.ToString("0#")
         SettingValues.Day(ViewDay).Profile2 = cmbProfile2.SelectedIndex
 
-        SettingValues.Day(ViewDay).BegTime3 = CStr(dtpBeg3.Value.Hour.ToString("0#")) & ":" & CStr(dtpBeg3.Value.Minute.ToString("0#"))
-        SettingValues.Day(ViewDay).EndTime3 = CStr(dtpEnd3.Value.Hour.ToString("0#")) & ":" & CStr(dtpEnd3.Value.Minute.ToString("0#"))
+        SettingValues.Day(ViewDay).BegTime3 = dtpBeg3.Value.Hour.ToString("0#") & ":" & dtpBeg3.Value.Minute.ToString("0#")
+        SettingValues.Day(ViewDay).EndTime3 = dtpEnd3.Value.Hour.ToString("0#") & ":" & dtpEnd3.Value.Minute.ToString("0#")
         SettingValues.Day(ViewDay).Profile3 = cmbProfile3.SelectedIndex
     End Sub
 
